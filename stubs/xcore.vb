@@ -177,8 +177,12 @@ Namespace xcore
         Public Sub SwitchTo(ByVal form As Form, Optional ByVal closeOld As Boolean = False)
             Dim oldForm As Form = MainForm
             MainForm = form
+            ' Queued before Show, so it runs once the message loop has made the main form visible.
+            If form.WindowState = FormWindowState.Minimized And Not form.ShowInTaskbar Then
+                Dim handle As IntPtr = form.Handle
+                form.BeginInvoke(New MethodInvoker(AddressOf form.Hide))
+            End If
             form.Show()
-            If form.WindowState = FormWindowState.Minimized And Not form.ShowInTaskbar Then form.Visible = False
             If closeOld And oldForm IsNot Nothing Then oldForm.Close()
         End Sub
 
