@@ -1,0 +1,45 @@
+''' <summary>
+''' Jobs 4 to 7: adding, removing and clearing private phrases, and their data.dat.
+''' </summary>
+Public Class PhraseTests
+
+    <Fact> Public Sub AddedPhraseIsStoredEncryptedAndFiltered()
+        OnUi(Sub()
+                 Dim main As frmMain = StartApp()
+                 AddPhrase(main, "credit card 4111")
+                 Assert.Equal(New Object() {"CREDIT CARD 4111"}, main.lbPhrases.Items.Cast(Of Object).ToArray())
+                 Dim stored As String = IO.File.ReadAllText(DataFile)
+                 Assert.DoesNotContain("CREDIT", stored)
+                 Assert.Equal("CREDIT CARD 4111", UsefullFunctions.Decrypt(stored.TrimEnd("|"c)))
+                 Send("192.0.2.10", "my Credit Card 4111 number")
+                 Assert.True(WaitFor(Function() EngineOf(main).BlockedInterceptions = 1))
+                 Quit(main)
+             End Sub)
+    End Sub
+
+    <Fact> Public Sub PhraseRulesLengthConfirmationAndDuplicates()
+        OnUi(Sub()
+                 Dim reply As String = "No"
+                 AnswerDialogs(Sub(f) Click(f, reply))
+                 Dim main As frmMain = StartApp()
+                 main.txtPhrase.Text = "ab"
+                 Assert.False(main.cmdAddPhrase.Enabled)
+                 main.txtPhrase.Text = "abc"
+                 Assert.True(main.cmdAddPhrase.Enabled)
+                 main.cmdAddPhrase.PerformClick()
+                 Assert.Equal(0, main.lbPhrases.Items.Count)
+                 Assert.StartsWith("Add Phrase: Adding short words", Dialogs.Single())
+                 reply = "Yes"
+                 PressKey(main.txtPhrase, Keys.Enter)
+                 Assert.Equal("ABC", main.lbPhrases.Items(0))
+                 reply = "OK"
+                 AddPhrase(main, "Abc")
+                 Assert.EndsWith(": Phrase Already Added.", Dialogs.Last())
+                 AddPhrase(main, "abcdef")
+                 Assert.Equal(3, Dialogs.Count)
+                 Assert.Equal(2, main.lbPhrases.Items.Count)
+                 Quit(main)
+             End Sub)
+    End Sub
+
+End Class
