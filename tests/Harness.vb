@@ -1,6 +1,8 @@
 Imports System.Reflection
 Imports System.Threading
 
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Runs the program's own code as Main joins it, each test on a UI thread of its own, feeds the
 ''' driver stand-in and answers the program's dialogs as a user would.
