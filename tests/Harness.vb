@@ -87,19 +87,17 @@ Friend Module Harness
     End Sub
 
     ''' <summary>
-    ''' From now on in this thread, each modal dialog that opens is handed once to answer; a
-    ''' message box is recorded in Dialogs first.
+    ''' From now on in this thread, the dialog opened last is handed to answer on each tick while
+    ''' it is open (outside the tick, so that a dialog it opens is answered too), a message box once,
+    ''' after it is recorded in Dialogs.
     ''' </summary>
     Public Sub AnswerDialogs(ByVal answer As Action(Of Form))
-        Dim seen As New HashSet(Of Form)
         Dim t As New Windows.Forms.Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
-                               For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
-                                   If f.Modal AndAlso f.Visible AndAlso seen.Add(f) Then
-                                       If f.GetType().Name = "MessageBoxForm" Then Dialogs.Add(f.Text & ": " & CStr(Field(f, "msgbox_text")))
-                                       answer(f)
-                                   End If
-                               Next
+                               Dim f As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(o) o.Modal AndAlso o.Visible)
+                               If f Is Nothing Then Exit Sub
+                               If f.GetType().Name = "MessageBoxForm" Then Dialogs.Add(f.Text & ": " & CStr(Field(f, "msgbox_text")))
+                               f.BeginInvoke(answer, f)
                            End Sub
         t.Start()
     End Sub
@@ -134,6 +132,13 @@ Friend Module Harness
     ''' </summary>
     Public Sub PressKey(ByVal target As Control, ByVal key As Keys)
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, New Object() {New KeyEventArgs(key)})
+    End Sub
+
+    ''' <summary>
+    ''' Clicks the close box at the right of a title bar.
+    ''' </summary>
+    Public Sub ClickCloseBox(ByVal bar As gdtitle.gdTitleBar)
+        GetType(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(bar, New Object() {New MouseEventArgs(MouseButtons.Left, 1, bar.Width - 4, 4, 0)})
     End Sub
 
     ''' <summary>

@@ -42,4 +42,67 @@ Public Class PhraseTests
              End Sub)
     End Sub
 
+    <Fact> Public Sub RemoveSelectedRestartsOrStopsTheEngineAndSaves()
+        OnUi(Sub()
+                 Dim main As frmMain = StartApp()
+                 AddPhrase(main, "secret plan")
+                 AddPhrase(main, "account 99")
+                 main.lbPhrases.SelectedIndex = 0
+                 Assert.True(main.cmdRemove.Enabled)
+                 main.cmdRemove.PerformClick()
+                 Assert.Equal("ACCOUNT 99", UsefullFunctions.Decrypt(IO.File.ReadAllText(DataFile).TrimEnd("|"c)))
+                 Send("192.0.2.1", "secret plan")
+                 Send("192.0.2.1", "account 99")
+                 Assert.True(WaitFor(Function() EngineOf(main).BlockedInterceptions = 1))
+                 Pump(0.3)
+                 Assert.Equal(1, EngineOf(main).BlockedInterceptions)
+
+                 main.lbPhrases.SelectedIndex = 0
+                 PressKey(main.lbPhrases, Keys.Delete)
+                 Assert.Equal(0, main.lbPhrases.Items.Count)
+                 Assert.False(EngineOf(main).Running)
+                 Assert.Equal(0, New IO.FileInfo(DataFile).Length)
+                 Quit(main)
+             End Sub)
+    End Sub
+
+    <Fact> Public Sub ClearAllEmptiesListStopsEngineAndDataFile()
+        OnUi(Sub()
+                 Dim main As frmMain = StartApp()
+                 AddPhrase(main, "secret plan")
+                 AddPhrase(main, "account 99")
+                 Assert.True(EngineOf(main).Running)
+                 main.cmdClearAll.PerformClick()
+                 Assert.Equal(0, main.lbPhrases.Items.Count)
+                 Assert.False(EngineOf(main).Running)
+                 Assert.Equal(0, New IO.FileInfo(DataFile).Length)
+                 Assert.False(main.cmdClearAll.Enabled)
+                 Quit(main)
+             End Sub)
+    End Sub
+
+    <Fact> Public Sub PhrasesWrittenByOneRunAreReadByTheNext()
+        OnUi(Sub()
+                 Dim first As frmMain = StartApp()
+                 AddPhrase(first, "secret plan")
+                 AddPhrase(first, "account 99")
+                 Quit(first)
+                 Dim main As frmMain = StartApp()
+                 Assert.Equal(New Object() {"SECRET PLAN", "ACCOUNT 99"}, main.lbPhrases.Items.Cast(Of Object).ToArray())
+                 Assert.True(EngineOf(main).Running)
+                 Quit(main)
+
+                 IO.File.WriteAllText(DataFile, "")
+                 main = StartApp()
+                 Assert.Equal(0, main.lbPhrases.Items.Count)
+                 Assert.False(EngineOf(main).Running)
+                 Quit(main)
+
+                 IO.File.WriteAllText(DataFile, UsefullFunctions.Encrypt("GOOD") & "|not an entry|" & UsefullFunctions.Encrypt("LOST") & "|")
+                 main = StartApp()
+                 Assert.Equal(New Object() {"GOOD"}, main.lbPhrases.Items.Cast(Of Object).ToArray())
+                 Quit(main)
+             End Sub)
+    End Sub
+
 End Class
