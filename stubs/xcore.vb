@@ -44,7 +44,8 @@ Namespace xcore
             AppContext.appIcon.Visible = True
             hasIcon = True
             AppContext.startMainApp()
-            Return True
+            ' A main form that closed itself while loading (the driver is missing) ends the program.
+            Return Not AppContext.MainForm.IsDisposed
         End Function
 
         ' The running copy keeps its process id in the instance file and watches it; a second copy
@@ -182,7 +183,11 @@ Namespace xcore
                 Dim handle As IntPtr = form.Handle
                 form.BeginInvoke(New MethodInvoker(AddressOf form.Hide))
             End If
-            form.Show()
+            Try
+                form.Show()
+            Catch ex As ObjectDisposedException
+                ' The form disposed itself in its Load.
+            End Try
             If closeOld And oldForm IsNot Nothing Then oldForm.Close()
         End Sub
 

@@ -16,14 +16,17 @@ Friend Module Harness
     Public Dialogs As New List(Of String)
 
     Sub New()
+        ' The tray icon belongs to the thread of the test that showed it first, which has ended by
+        ' the time the process exits; its finalizer would then fail to reach that thread.
+        GC.SuppressFinalize(core.AppContext.appIcon)
         IO.File.WriteAllText(Feed, "")
         Environment.SetEnvironmentVariable("FILTERENGINE_FEED", Feed)
     End Sub
 
     ''' <summary>
-    ''' Runs body on a new UI thread, after resetting the settings and files a test starts from.
+    ''' Resets the settings and files a test starts from.
     ''' </summary>
-    Public Sub OnUi(ByVal body As Action)
+    Public Sub Reset()
         core.myAppSettings.setValue("FirstRun", "1")
         core.myAppSettings.setValue("State", 1)
         core.myAppSettings.setValue("ShowNotifications", 1)
@@ -32,6 +35,13 @@ Friend Module Harness
         IO.File.Delete(DataFile)
         IO.File.Delete(IpListFile)
         Dialogs.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' Runs body on a new UI thread, from the reset settings and files.
+    ''' </summary>
+    Public Sub OnUi(ByVal body As Action)
+        Reset()
         Dim failure As Runtime.ExceptionServices.ExceptionDispatchInfo = Nothing
         Dim t As New Thread(Sub()
                                 Try
