@@ -76,7 +76,7 @@ Partial Class frmAbout
         Me.lblCopyright.AutoSize = True
         Me.lblCopyright.BackColor = System.Drawing.Color.Transparent
         Me.lblCopyright.Font = New System.Drawing.Font("Microsoft Sans Serif", 6.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblCopyright.Location = New System.Drawing.Point(9, 104)
+        Me.lblCopyright.Location = New System.Drawing.Point(9, 100)
         Me.lblCopyright.Name = "lblCopyright"
         Me.lblCopyright.TabIndex = 4
         Me.lblCopyright.Text = "Copyright © 2009 Sample Vendor, Inc. All Rights Reserved."
@@ -86,7 +86,7 @@ Partial Class frmAbout
         Me.cmdOk.BackgroundImage = Global.FirewallFortify.My.Resources.Resources.button_ok
         Me.cmdOk.ButtonTheme = fsButton.fsButton.Themes.LunaTheme
         Me.cmdOk.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.cmdOk.Location = New System.Drawing.Point(280, 100)
+        Me.cmdOk.Location = New System.Drawing.Point(280, 122)
         Me.cmdOk.Name = "cmdOk"
         Me.cmdOk.Size = New System.Drawing.Size(68, 22)
         Me.cmdOk.TabIndex = 5
@@ -96,7 +96,7 @@ Partial Class frmAbout
         'frmAbout
         '
         Me.AcceptButton = Me.cmdOk
-        Me.ClientSize = New System.Drawing.Size(360, 134)
+        Me.ClientSize = New System.Drawing.Size(360, 156)
         Me.ControlBox = False
         Me.Controls.Add(Me.cmdOk)
         Me.Controls.Add(Me.lblCopyright)

@@ -165,6 +165,8 @@ Namespace xcore
 
         Public Sub New()
             AddHandler appIcon.DoubleClick, Sub(sender, e) RaiseEvent DoubleClick(sender, e)
+            ' The icon leaves the tray when the message loop ends, while the display is still open.
+            AddHandler Application.ThreadExit, Sub(sender, e) appIcon.Visible = False
         End Sub
 
         Friend Sub startMainApp()

@@ -22,12 +22,14 @@ Public Class ProgramTests
                  core.myAppSettings.setValue("FirstRun", "")
                  AnswerDialogs(Sub(f) Click(f, "OK"))
                  Dim main As frmMain = Nothing
+                 Dim inTray As Boolean = False
                  Dim t As New Windows.Forms.Timer With {.Interval = 200}
                  AddHandler t.Tick, Sub()
                                         If Dialogs.Any(Function(d) d.Contains("unexpected error")) Then
                                             Application.ExitThread()
                                         ElseIf main Is Nothing AndAlso Dialogs.Count = 1 AndAlso core.AppContext.MainForm.Visible Then
                                             main = core.AppContext.MainForm
+                                            inTray = core.AppContext.appIcon.Visible
                                             AddHandler main.lblStatistic.Paint, AddressOf Fault
                                             main.lblStatistic.Invalidate()
                                         End If
@@ -45,7 +47,7 @@ Public Class ProgramTests
                  Assert.True((Date.Now - started).TotalSeconds >= 5)
                  Assert.StartsWith("Using Firewall Fortify: Your Private Words and Phrases list is empty.", Dialogs(0))
                  Assert.NotNull(main)
-                 Assert.True(core.AppContext.appIcon.Visible)
+                 Assert.True(inTray)
                  Assert.Equal("1", core.myAppSettings.getValue("FirstRun", ""))
                  Assert.NotEqual("", core.myAppSettings.getValue("FirstUse", ""))
                  Assert.EndsWith("test fault", Dialogs(1))
