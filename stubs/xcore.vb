@@ -127,7 +127,8 @@ Namespace xcore
             End Using
         End Sub
 
-        ' The user's XDG autostart entry stands for the Windows Run key on this host.
+        ' The user's XDG autostart entry stands for the Windows Run key on this host; it starts the
+        ' program through its launcher.
         Private Function startupFile() As String
             Return IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "autostart", Application.ProductName & ".desktop")
         End Function
@@ -141,7 +142,7 @@ Namespace xcore
             If enable Then
                 IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(file))
                 IO.File.WriteAllText(file, "[Desktop Entry]" & vbLf & "Type=Application" & vbLf & "Name=" & Application.ProductName & vbLf & _
-                                     "Exec=env MONO_IOMAP=all mono """ & Application.ExecutablePath & """" & vbLf)
+                                     "Exec=env MONO_IOMAP=all """ & IO.Path.ChangeExtension(Application.ExecutablePath, Nothing) & """" & vbLf)
             ElseIf IO.File.Exists(file) Then
                 IO.File.Delete(file)
             End If
