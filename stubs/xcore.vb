@@ -18,7 +18,7 @@ Namespace xcore
         Private instanceWatcher As IO.FileSystemWatcher
 
         ' The per-user folder of the program's own files (instance file).
-        Friend Function dataDir() As String
+        Private Function dataDir() As String
             Return IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), Application.ProductName)
         End Function
 
