@@ -158,10 +158,6 @@ Friend Module Harness
         IO.File.AppendAllText(Feed, "10.0.0.2" & vbTab & "40000" & vbTab & destination & vbTab & "443" & vbTab & "mailer" & vbTab & "/usr/bin/mailer" & vbTab & payload & vbLf)
     End Sub
 
-    Public Function Counter(ByVal main As frmMain) As String
-        Return main.lblStatistic.Text
-    End Function
-
     ''' <summary>
     ''' Adds a phrase as the user does: types it and clicks Add.
     ''' </summary>
