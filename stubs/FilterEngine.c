@@ -42,7 +42,7 @@ void FilterEngine_SetConfig(const char *matchStrings, const char *allow, const c
 static int listHolds(const char *list, const char *addr)
 {
     size_t n = strlen(addr);
-    for (const char *p = list; *p; p = strchr(p, '\n') ? strchr(p, '\n') + 1 : p + strlen(p))
+    for (const char *p = list; p; p = strchr(p, '\n'), p = p ? p + 1 : NULL)
         if (strncmp(p, addr, n) == 0 && (p[n] == '\n' || p[n] == 0))
             return 1;
     return 0;
@@ -60,6 +60,8 @@ static void handlePacket(char *line)
 
     pthread_mutex_lock(&configLock);
     char *list = copyOf(phrases);
+    if (listHolds(allowIPs, field[2])) verdict = 0;
+    else if (listHolds(blockIPs, field[2])) verdict = ACTION_BLOCK;
     pthread_mutex_unlock(&configLock);
     for (char *save, *phrase = strtok_r(list, "\n", &save); phrase; phrase = strtok_r(NULL, "\n", &save))
         if (strcasestr(field[6], phrase) && strlen(match) + strlen(phrase) + 2 < sizeof match) {
@@ -68,11 +70,6 @@ static void handlePacket(char *line)
         }
     free(list);
     if (!*match) return;
-
-    pthread_mutex_lock(&configLock);
-    if (listHolds(allowIPs, field[2])) verdict = 0;
-    else if (listHolds(blockIPs, field[2])) verdict = ACTION_BLOCK;
-    pthread_mutex_unlock(&configLock);
     if (verdict < 0)
         verdict = packetMatched(field[0], atoi(field[1]), field[2], atoi(field[3]), field[4], field[5], match) == ACTION_BLOCK;
     if (verdict == ACTION_BLOCK)
