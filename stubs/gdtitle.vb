@@ -54,10 +54,12 @@ Namespace gdtitle
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             e.Graphics.Clear(Color.Navy)
             If captionImage IsNot Nothing Then e.Graphics.DrawImage(captionImage, ClientRectangle)
-            TextRenderer.DrawText(e.Graphics, Text, New Font(Font, FontStyle.Bold), New Rectangle(6, 0, Width - Height - 6, Height), Color.White, TextFormatFlags.VerticalCenter Or TextFormatFlags.Left)
-            If Not hideCloseBox Then
-                TextRenderer.DrawText(e.Graphics, "X", New Font(Font, FontStyle.Bold), closeBox, Color.White, TextFormatFlags.VerticalCenter Or TextFormatFlags.HorizontalCenter)
-            End If
+            Using bold As New Font(Font, FontStyle.Bold)
+                TextRenderer.DrawText(e.Graphics, Text, bold, New Rectangle(6, 0, Width - Height - 6, Height), Color.White, TextFormatFlags.VerticalCenter Or TextFormatFlags.Left)
+                If Not hideCloseBox Then
+                    TextRenderer.DrawText(e.Graphics, "X", bold, closeBox, Color.White, TextFormatFlags.VerticalCenter Or TextFormatFlags.HorizontalCenter)
+                End If
+            End Using
         End Sub
 
         Protected Overrides Sub OnMouseClick(ByVal e As MouseEventArgs)
