@@ -1,8 +1,8 @@
 /* Stand-in for the packet filter driver (FilterEngine.dll), which can't be had here. It takes
  * outgoing traffic from a packet feed instead of the network: the file named by FILTERENGINE_FEED,
- * followed as lines are appended to it. Each line is one packet, tab-separated: source address,
- * source port, destination address, destination port, process name, module path, payload.
- * Each verdict is printed on standard output. */
+ * followed from its end at each start as lines are appended to it. Each line is one packet,
+ * tab-separated: source address, source port, destination address, destination port, process
+ * name, module path, payload. Each verdict is printed on standard output. */
 #define _GNU_SOURCE
 #include <pthread.h>
 #include <stdio.h>
@@ -22,7 +22,7 @@ static char *phrases, *allowIPs, *blockIPs;
 static pthread_t filterThread;
 static volatile int running, stopRequested;
 static FILE *feed;
-static long feedOffset; /* lines before it are handled, also across restarts in this process */
+static long feedOffset; /* lines before it are handled or were there before the engine started */
 static PacketMatchedCallback packetMatched;
 static MessageBlockedCallback messageBlocked;
 
@@ -108,6 +108,9 @@ int FilterEngine_Start(PacketMatchedCallback fnPacketMatched, MessageBlockedCall
         *message = strdup("The Firewall Fortify filter driver is not loaded (no packet feed: set FILTERENGINE_FEED to a readable file).");
         return 0;
     }
+    /* Like a driver, the engine sees only the traffic that passes while it runs. */
+    fseek(feed, 0, SEEK_END);
+    feedOffset = ftell(feed);
     packetMatched = fnPacketMatched;
     messageBlocked = fnMessageBlocked;
     stopRequested = 0;

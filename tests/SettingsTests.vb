@@ -11,10 +11,15 @@ Public Class SettingsTests
                  Assert.Equal(0, core.myAppSettings.getValue("State", 1))
                  Assert.Equal("Firewall Fortify Protection OFF", core.AppContext.appIcon.Text)
                  Assert.False(EngineOf(main).Running)
+                 Send("192.0.2.1", "secret plan sent while off")
                  main.chkFilter.Checked = True
                  Assert.Equal(1, core.myAppSettings.getValue("State", 0))
                  Assert.Equal("Firewall Fortify Protection ON", core.AppContext.appIcon.Text)
                  Assert.True(EngineOf(main).Running)
+                 Send("192.0.2.2", "secret plan sent while on")
+                 Assert.True(WaitFor(Function() EngineOf(main).BlockedInterceptions = 1))
+                 Pump(0.5)
+                 Assert.Equal(1, EngineOf(main).BlockedInterceptions)
                  Quit(main)
              End Sub)
     End Sub
