@@ -44,7 +44,9 @@ Namespace xcore
             AppContext.appIcon.Visible = True
             hasIcon = True
             AppContext.startMainApp()
-            ' A main form that closed itself while loading (the driver is missing) ends the program.
+            ' A main form that closed itself while loading (the driver is missing) ends the program;
+            ' its icon leaves the tray first, while the display is still open.
+            If AppContext.MainForm.IsDisposed Then AppContext.appIcon.Visible = False
             Return Not AppContext.MainForm.IsDisposed
         End Function
 

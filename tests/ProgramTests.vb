@@ -143,6 +143,7 @@ Public Class ProgramTests
                      Environment.SetEnvironmentVariable("FILTERENGINE_FEED", Feed)
                  End Try
                  Assert.True(core.AppContext.MainForm.IsDisposed)
+                 Assert.False(core.AppContext.appIcon.Visible)
                  Assert.Contains("filter driver is not loaded", Dialogs(0))
                  Assert.All(Dialogs, Sub(d) Assert.Equal(Dialogs(0), d))
 
