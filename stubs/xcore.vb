@@ -130,7 +130,7 @@ Namespace xcore
         End Sub
 
         ' The user's XDG autostart entry stands for the Windows Run key on this host; it starts the
-        ' program through its launcher.
+        ' program through its launcher, with the driver stand-in's packet feed that this copy has.
         Private Function startupFile() As String
             Return IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "autostart", Application.ProductName & ".desktop")
         End Function
@@ -142,9 +142,11 @@ Namespace xcore
         Public Sub setStartup(ByVal enable As Boolean)
             Dim file As String = startupFile()
             If enable Then
+                Dim feed As String = Environment.GetEnvironmentVariable("FILTERENGINE_FEED")
+                If feed <> "" Then feed = " ""FILTERENGINE_FEED=" & IO.Path.GetFullPath(feed) & """"
                 IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(file))
                 IO.File.WriteAllText(file, "[Desktop Entry]" & vbLf & "Type=Application" & vbLf & "Name=" & Application.ProductName & vbLf & _
-                                     "Exec=env MONO_IOMAP=all """ & IO.Path.ChangeExtension(Application.ExecutablePath, Nothing) & """" & vbLf)
+                                     "Exec=env MONO_IOMAP=all" & feed & " """ & IO.Path.ChangeExtension(Application.ExecutablePath, Nothing) & """" & vbLf)
             ElseIf IO.File.Exists(file) Then
                 IO.File.Delete(file)
             End If

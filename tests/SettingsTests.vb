@@ -29,7 +29,7 @@ Public Class SettingsTests
         OnUi(Sub()
                  Dim main As frmMain = StartApp()
                  main.chkStartup.Checked = True
-                 Assert.True(IO.File.Exists(entry))
+                 Assert.Contains("Exec=env MONO_IOMAP=all ""FILTERENGINE_FEED=" & Feed & """ """, IO.File.ReadAllText(entry))
                  Quit(main)
                  main = StartApp()
                  Assert.True(main.chkStartup.Checked)
