@@ -720,6 +720,9 @@ Public Class frmMain
         Me.UpdateStatistic()
         If bMakeVisible Then
             bMakeVisible = False
+            ' Hidden first, so that a window that is already showing (no tray icon) is restored
+            ' through iconDblClick's password check too.
+            Me.Visible = False
             iconDblClick(Nothing, Nothing)
         End If
 

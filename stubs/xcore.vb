@@ -180,15 +180,19 @@ Namespace xcore
 
         ''' <summary>
         ''' The form becomes the main form and is shown, so its Load runs; a form that starts
-        ''' minimized and out of the taskbar then stays hidden in the tray.
+        ''' minimized and out of the taskbar, and that its Load leaves out of it, then stays hidden
+        ''' in the tray.
         ''' </summary>
         Public Sub SwitchTo(ByVal form As Form, Optional ByVal closeOld As Boolean = False)
             Dim oldForm As Form = MainForm
             MainForm = form
-            ' Queued before Show, so it runs once the message loop has made the main form visible.
+            ' Queued before Show, so it runs once the message loop has made the main form visible;
+            ' a Load that puts the form in the taskbar keeps it showing.
             If form.WindowState = FormWindowState.Minimized And Not form.ShowInTaskbar Then
                 Dim handle As IntPtr = form.Handle
-                form.BeginInvoke(New MethodInvoker(AddressOf form.Hide))
+                form.BeginInvoke(New MethodInvoker(Sub()
+                                                       If Not form.ShowInTaskbar Then form.Hide()
+                                                   End Sub))
             End If
             Try
                 form.Show()

@@ -71,6 +71,20 @@ Public Class SettingsTests
                  Assert.True(main.Visible)
                  Assert.Equal(": You have entered an incorrect password.", Dialogs.Last().Substring(Dialogs.Last().IndexOf(":")))
 
+                 ' Without a tray icon the window opens by itself at start, through the same prompt.
+                 Quit(main)
+                 core.hasIcon = False
+                 typed.Enqueue("{ESC}")
+                 globals.startMainApp()
+                 core.hasIcon = True
+                 main = core.AppContext.MainForm
+                 Assert.True(WaitFor(Function() typed.Count = 0))
+                 Pump(0.5)
+                 Assert.False(main.Visible)
+                 typed.Enqueue("s3cret")
+                 main.mnuOpen.PerformClick()
+                 Assert.True(main.Visible)
+
                  main.txtPassword.Text = ""
                  main.btnSave.PerformClick()
                  ClickCloseBox(main.myTitleBar)
