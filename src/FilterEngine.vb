@@ -267,6 +267,11 @@ Public Class FilterEngine
       If (bExitReq) Then
         SyncLock GetType(FilterEngine)
           nAllowedInterceptions += 1
+          ' No dialog answers this query now; once no callback waits on it, it is dropped, so a
+          ' restarted engine neither asks for it nor keeps its decision.
+          Dim qry As Query = queryList(strQueryKey)
+          qry.nRefs -= 1
+          If (qry.nRefs = 0) Then queryList.Remove(strQueryKey)
         End SyncLock
         Return ACTION_ALLOW
       End If
