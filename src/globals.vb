@@ -12,6 +12,7 @@ Module globals
     Private Declare Function WaitForSingleObject Lib "kernel32" (ByVal hHandle As IntPtr, ByVal dwMilliseconds As Long) As Long
     Private Declare Function FindWindow Lib "user32.dll" Alias "FindWindowA" (<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpClassName As String, <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpWindowName As String) As IntPtr
     Private Declare Function PostMessage Lib "user32.dll" Alias "PostMessageA" (ByVal hwnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
+    Private Declare Function GetWindowThreadProcessId Lib "user32.dll" (ByVal hwnd As IntPtr, ByRef lpdwProcessId As Integer) As Integer
     Private Const WM_CLOSE As Integer = &H10
 #End Region
 
@@ -38,8 +39,12 @@ Module globals
             If (myArg = "/kill") Then
                 ' The window is matched by its title, which must equal the assembly name.
                 Dim handle As IntPtr = FindWindow(Nothing, Reflection.Assembly.GetExecutingAssembly().GetName().Name)
+                ' A window handle cannot be waited on; the process that owns the window can.
+                Dim ownerId As Integer
+                GetWindowThreadProcessId(handle, ownerId)
+                Dim owner As Process = If(ownerId = 0, Nothing, Process.GetProcessById(ownerId))
                 Call PostMessage(handle, WM_CLOSE, 0, 0)
-                WaitForSingleObject(handle, 9000)
+                If owner IsNot Nothing Then WaitForSingleObject(owner.Handle, 9000)
 
                 For Each MyProcess As Process In System.Diagnostics.Process.GetProcessesByName(System.Diagnostics.Process.GetCurrentProcess.ProcessName)
                     If MyProcess.Id <> Diagnostics.Process.GetCurrentProcess.Id Then
