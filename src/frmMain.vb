@@ -164,11 +164,11 @@ Public Class frmMain
         ' Read Data From File
         ReadPhrasesFromFile()
 
-        ' Update State Information
-        UpdateStateInfo()
-
         ' Load IP List
         Me.LoadIPList()
+
+        ' Update State Information
+        UpdateStateInfo()
 
         ' Loading App Settings
         Me.LoadApplicationSettings()
