@@ -51,8 +51,8 @@ Partial Class frmMain
     Friend WithEvents chkShowNotifications As System.Windows.Forms.CheckBox
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents lblStatistic As System.Windows.Forms.Label
-    Friend WithEvents FsButton3 As fsButton.fsButton
-    Friend WithEvents FsButton2 As fsButton.fsButton
+    Friend WithEvents btnClearAllowedIPs As fsButton.fsButton
+    Friend WithEvents btnClearBlockedIPs As fsButton.fsButton
     Friend WithEvents Label1 As System.Windows.Forms.Label
 
     ' NOTE: The following procedure is required by the Windows Form Designer
@@ -83,8 +83,8 @@ Partial Class frmMain
         Me.rbPrompt = New System.Windows.Forms.RadioButton
         Me.rbAutoBlock = New System.Windows.Forms.RadioButton
         Me.chkShowNotifications = New System.Windows.Forms.CheckBox
-        Me.FsButton2 = New fsButton.fsButton
-        Me.FsButton3 = New fsButton.fsButton
+        Me.btnClearBlockedIPs = New fsButton.fsButton
+        Me.btnClearAllowedIPs = New fsButton.fsButton
         Me.tmrRenew = New System.Windows.Forms.Timer(Me.components)
         Me.grpPhrases = New System.Windows.Forms.GroupBox
         Me.lblMessage = New System.Windows.Forms.Label
@@ -314,33 +314,33 @@ Partial Class frmMain
                 "found and blocked one of your private words and phrases.")
         Me.chkShowNotifications.UseVisualStyleBackColor = True
         '
-        'FsButton2
+        'btnClearBlockedIPs
         '
-        Me.FsButton2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.FsButton2.BackgroundImage = My.Resources.Resources.Add
-        Me.FsButton2.ButtonTheme = fsButton.fsButton.Themes.office2007_blueish
-        Me.FsButton2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.FsButton2.Location = New System.Drawing.Point(453, 25)
-        Me.FsButton2.Name = "FsButton2"
-        Me.FsButton2.Size = New System.Drawing.Size(136, 22)
-        Me.FsButton2.TabIndex = 65
-        Me.FsButton2.Text = "Clear Blocked IP List"
-        Me.FsButton2.ThemeColor = System.Drawing.Color.Empty
-        Me.ttMain.SetToolTip(Me.FsButton2, resources.GetString("FsButton2.ToolTip"))
+        Me.btnClearBlockedIPs.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnClearBlockedIPs.BackgroundImage = My.Resources.Resources.Add
+        Me.btnClearBlockedIPs.ButtonTheme = fsButton.fsButton.Themes.office2007_blueish
+        Me.btnClearBlockedIPs.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.btnClearBlockedIPs.Location = New System.Drawing.Point(453, 25)
+        Me.btnClearBlockedIPs.Name = "btnClearBlockedIPs"
+        Me.btnClearBlockedIPs.Size = New System.Drawing.Size(136, 22)
+        Me.btnClearBlockedIPs.TabIndex = 65
+        Me.btnClearBlockedIPs.Text = "Clear Blocked IP List"
+        Me.btnClearBlockedIPs.ThemeColor = System.Drawing.Color.Empty
+        Me.ttMain.SetToolTip(Me.btnClearBlockedIPs, resources.GetString("btnClearBlockedIPs.ToolTip"))
         '
-        'FsButton3
+        'btnClearAllowedIPs
         '
-        Me.FsButton3.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.FsButton3.BackgroundImage = My.Resources.Resources.Add
-        Me.FsButton3.ButtonTheme = fsButton.fsButton.Themes.office2007_blueish
-        Me.FsButton3.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.FsButton3.Location = New System.Drawing.Point(309, 25)
-        Me.FsButton3.Name = "FsButton3"
-        Me.FsButton3.Size = New System.Drawing.Size(136, 22)
-        Me.FsButton3.TabIndex = 66
-        Me.FsButton3.Text = "Clear Trusted IP List"
-        Me.FsButton3.ThemeColor = System.Drawing.Color.Empty
-        Me.ttMain.SetToolTip(Me.FsButton3, resources.GetString("FsButton3.ToolTip"))
+        Me.btnClearAllowedIPs.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnClearAllowedIPs.BackgroundImage = My.Resources.Resources.Add
+        Me.btnClearAllowedIPs.ButtonTheme = fsButton.fsButton.Themes.office2007_blueish
+        Me.btnClearAllowedIPs.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.btnClearAllowedIPs.Location = New System.Drawing.Point(309, 25)
+        Me.btnClearAllowedIPs.Name = "btnClearAllowedIPs"
+        Me.btnClearAllowedIPs.Size = New System.Drawing.Size(136, 22)
+        Me.btnClearAllowedIPs.TabIndex = 66
+        Me.btnClearAllowedIPs.Text = "Clear Trusted IP List"
+        Me.btnClearAllowedIPs.ThemeColor = System.Drawing.Color.Empty
+        Me.ttMain.SetToolTip(Me.btnClearAllowedIPs, resources.GetString("btnClearAllowedIPs.ToolTip"))
         '
         'tmrRenew
         '
@@ -485,8 +485,8 @@ Partial Class frmMain
         '
         Me.GroupBox1.BackColor = System.Drawing.Color.Transparent
         Me.GroupBox1.Controls.Add(Me.Label1)
-        Me.GroupBox1.Controls.Add(Me.FsButton3)
-        Me.GroupBox1.Controls.Add(Me.FsButton2)
+        Me.GroupBox1.Controls.Add(Me.btnClearAllowedIPs)
+        Me.GroupBox1.Controls.Add(Me.btnClearBlockedIPs)
         Me.GroupBox1.Controls.Add(Me.lblStatistic)
         Me.GroupBox1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.GroupBox1.ForeColor = System.Drawing.Color.Navy

@@ -222,7 +222,7 @@ Public Class frmMain
     End Sub
 
     ' Display Key Request Frame
-    Private Sub lnkKey_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub lnkKey_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkKey.LinkClicked
         ' Create Form To Display
 
         Dim myNewForm = New xcore.key
@@ -590,7 +590,7 @@ Public Class frmMain
     End Sub
 
 
-    Private Sub cmdAddPhrase_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddPhrase.Click
+    Private Sub cmdAddPhrase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddPhrase.Click
         Me.AddListItem()
     End Sub
 
@@ -598,11 +598,11 @@ Public Class frmMain
         Me.SaveAllSettings()
     End Sub
 
-    Private Sub cmdRemove_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRemove.Click
+    Private Sub cmdRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRemove.Click
         Me.RemoveListItem()
     End Sub
 
-    Private Sub FsButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClearAll.Click
+    Private Sub cmdClearAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClearAll.Click
         ' Remove All Items From List
         Try
             lbPhrases.Items.Clear()
@@ -639,13 +639,6 @@ Public Class frmMain
             Me.StopFilter()
 
         End If
-    End Sub
-
-    Private Sub lnkKey_LinkClicked_1(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkKey.LinkClicked
-        ' Create Form To Display
-        Dim myNewForm = New xcore.key
-        Me.Hide()
-        myNewForm.Show()
     End Sub
 
     ''' <summary>
@@ -760,19 +753,11 @@ Public Class frmMain
         Me.Engine.UpdateConfig()
     End Sub
 
-    Private Sub btnClearAllowedIPs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnClearAllowedIPs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClearAllowedIPs.Click
         ClearIPs(True)
     End Sub
-    Private Sub btnClearBlockedIPs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnClearBlockedIPs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClearBlockedIPs.Click
 
-        ClearIPs(False)
-    End Sub
-
-    Private Sub FsButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FsButton3.Click
-        ClearIPs(True)
-    End Sub
-
-    Private Sub FsButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FsButton2.Click
         ClearIPs(False)
     End Sub
 

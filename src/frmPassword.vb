@@ -27,10 +27,10 @@ Public Class frmPassword
         Me.SetStyle(ControlStyles.ResizeRedraw, True)
         Me.SetStyle(ControlStyles.UserPaint, True)
     End Sub
-    Private Sub cmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOk.Click
         CheckPassword()
     End Sub
-    Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
 
         boolValidPass = False
         Me.Close()
@@ -72,13 +72,6 @@ Public Class frmPassword
     End Sub
 
     Private Sub myTitleBar_OnCloseBoxClicked() Handles myTitleBar.OnCloseBoxClicked
-        boolValidPass = False
-        Me.Close()
-    End Sub
-    Private Sub FsButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOk.Click
-        CheckPassword()
-    End Sub
-    Private Sub FsButton1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         boolValidPass = False
         Me.Close()
     End Sub
