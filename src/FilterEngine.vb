@@ -165,9 +165,9 @@ Public Class FilterEngine
     FilterEngine_SetConfig(strPhrases, strAllowIPs, strBlockIPs)
   End Sub
 
-  Public Function StartEngine(ByRef bDriverNodLoaded As Boolean, ByRef strErr As String) As Boolean
+  Public Function StartEngine(ByRef bDriverNotLoaded As Boolean, ByRef strErr As String) As Boolean
 
-    bDriverNodLoaded = False
+    bDriverNotLoaded = False
     ' When already running, nothing is restarted and the driver flag stays False.
     If (bRunning) Then
       Return True
@@ -189,10 +189,10 @@ Public Class FilterEngine
       Return True
     End If
 
-    ' bDriverNodLoaded is set only for ERRORCODE_NODRIVER. Other failures leave it False, with
+    ' bDriverNotLoaded is set only for ERRORCODE_NODRIVER. Other failures leave it False, with
     ' details in strErr.
     If (errorCode = ERRORCODE_NODRIVER) Then
-      bDriverNodLoaded = True
+      bDriverNotLoaded = True
     End If
 
     Return False
@@ -216,7 +216,7 @@ Public Class FilterEngine
   Private Function PacketMatched(<MarshalAs(UnmanagedType.LPStr)> ByVal sourceAddr As String, ByVal sourcePort As Integer, <MarshalAs(UnmanagedType.LPStr)> ByVal destAddr As String, ByVal destPort As Integer, <MarshalAs(UnmanagedType.LPStr)> ByVal processName As String, <MarshalAs(UnmanagedType.LPStr)> ByVal modulePathName As String, <MarshalAs(UnmanagedType.LPStr)> ByVal matchStrings As String) As Integer
 
     ' If mode is Auto...
-    If (Core.myAppSettings.getValue("BlockMode", "Auto") <> "Prompt") Then
+    If (core.myAppSettings.getValue("BlockMode", "Auto") <> "Prompt") Then
       ' ... Block without validating with the components source address, port number and process name
       SyncLock GetType(FilterEngine)
         nBlockedInterceptions += 1
@@ -407,8 +407,8 @@ Public Class FilterEngine
         Me.notifyMsg = Nothing
       End If
     End SyncLock
-    If (notifyMsg IsNot Nothing AndAlso Core.myAppSettings.getValue("ShowNotifications", 1) = 1) Then
-      Core.AppContext.appIcon.ShowBalloonTip(BALLOON_SHOW_MS, "Firewall Fortify", notifyMsg, ToolTipIcon.Info)
+    If (notifyMsg IsNot Nothing AndAlso core.myAppSettings.getValue("ShowNotifications", 1) = 1) Then
+      core.AppContext.appIcon.ShowBalloonTip(BALLOON_SHOW_MS, "Firewall Fortify", notifyMsg, ToolTipIcon.Info)
       ' Note that the balloon is showing
       bBalloon = True
       ' Note time balloon created
@@ -421,8 +421,8 @@ Public Class FilterEngine
       bBalloon = False
       ' Refresh system tray icon
       ' Hide or unhide are both required
-      Core.AppContext.appIcon.Visible = False
-      Core.AppContext.appIcon.Visible = True
+      core.AppContext.appIcon.Visible = False
+      core.AppContext.appIcon.Visible = True
     End If
   End Sub
 
