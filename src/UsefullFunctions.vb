@@ -1,13 +1,10 @@
 Module UsefullFunctions
-    Private encryptor As EncryptionUtil
     Private EncryptionKey As String = "FirewallFortify"
     ''' <summary>
     ''' Swaps the two bytes unconditionally, for example &amp;H1234 becomes &amp;H3412.
     ''' </summary>
     Public Function ntohs(ByVal myBigEndian As UInt16) As UInt16
-        Dim muLittleEndian As UInt16
-        muLittleEndian = ((myBigEndian >> 8) And &HFF) Or ((myBigEndian << 8) And &HFF00)
-        Return muLittleEndian
+        Return ((myBigEndian >> 8) And &HFF) Or ((myBigEndian << 8) And &HFF00)
     End Function
 
 
@@ -42,13 +39,11 @@ Module UsefullFunctions
     ''' once.
     ''' </summary>
     Public Function Encrypt(ByVal Text As String) As String
-        encryptor = New EncryptionUtil
-        Return encryptor.EncryptString128Bit(Text, EncryptionKey)
+        Return New EncryptionUtil().EncryptString128Bit(Text, EncryptionKey)
     End Function
 
     Public Function Decrypt(ByVal CryptedText As String) As String
-        encryptor = New EncryptionUtil
-        Return encryptor.DecryptString128Bit(CryptedText, EncryptionKey)
+        Return New EncryptionUtil().DecryptString128Bit(CryptedText, EncryptionKey)
     End Function
 
 #End Region

@@ -14,8 +14,7 @@ Public Class frmAbout
     End Sub
 
     Private Sub frmAbout_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim f As System.Windows.Forms.Form = Me
-        adjustForDPI(f, 0, 0)
+        adjustForDPI(Me, 0, 0)
         Me.BackgroundImage = frmBackground(Me.Width, Me.Height)
 
         Me.myTitleBar.Text = "About " & Application.ProductName

@@ -342,7 +342,7 @@ Public Class frmMain
 
             If rStr <> "" Then
                 'Get Data.
-                Dim data() As String = rStr.Split(CType("|", Char))
+                Dim data() As String = rStr.Split("|"c)
                 Dim i As Integer
 
                 ' The writer ends every entry with "|", so the split leaves an empty last element
@@ -493,7 +493,7 @@ Public Class frmMain
                     Continue While
                 End If
 
-                Dim data() As String = line.Split(CType(":", Char))
+                Dim data() As String = line.Split(":"c)
                 ' If Entry Acceptable Then Continue Processing
                 If data.GetLength(0) = 2 Then
                     ' Get First String And Convert It To Lowercase
@@ -502,12 +502,10 @@ Public Class frmMain
                         ' 'ALLOW' Command
                     Case "allow"
                         Engine.AddAddrFilter(data(1).Trim(), True)
-                        Exit Select
 
                         ' 'DENY' Command
                     Case "deny"
                         Engine.AddAddrFilter(data(1).Trim(), False)
-                        Exit Select
                     End Select
                 End If
             End While
@@ -558,7 +556,7 @@ Public Class frmMain
         xcore.core.myAppSettings.setValue("ShowNotifications", Int(chkShowNotifications.Checked))
 
         ' Save Startup Information
-        xcore.core.myAppSettings.setStartup((chkStartup.CheckState <> 0))
+        xcore.core.myAppSettings.setStartup((chkStartup.CheckState <> CheckState.Unchecked))
 
         ' Save Password Information
         If txtPassword.Text <> "" Then
@@ -646,7 +644,7 @@ Public Class frmMain
     ''' </summary>
     Private Sub chkStartup_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkStartup.CheckedChanged
         ' Save Startup Information
-        xcore.core.myAppSettings.setStartup((chkStartup.CheckState <> 0))
+        xcore.core.myAppSettings.setStartup((chkStartup.CheckState <> CheckState.Unchecked))
     End Sub
 
     Private Sub rbPrompt_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbPrompt.CheckedChanged

@@ -36,8 +36,7 @@ Public Class frmPassword
         Me.Close()
     End Sub
     Private Sub frmPassword_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim f As System.Windows.Forms.Form = Me
-        adjustForDPI(f, 0, 0)
+        adjustForDPI(Me, 0, 0)
         ' This reads Width and Height after adjustForDPI, so the background matches the adjusted
         ' size.
         Me.BackgroundImage = frmBackground(Me.Width, Me.Height)
@@ -59,7 +58,7 @@ Public Class frmPassword
     Private Sub CheckPassword()
 
         ' The typed text must equal the decrypted "PKey" setting exactly.
-        If txtPassword.Text = UsefullFunctions.Decrypt(CStr(myAppSettings.getValue("PKey", String.Empty))) Then
+        If txtPassword.Text = UsefullFunctions.Decrypt(myAppSettings.getValue("PKey", String.Empty)) Then
             boolValidPass = True
             Me.Close()
         Else

@@ -31,8 +31,7 @@ Public Class frmPrompt
     End Sub
 
     Private Sub frmPrompt_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim f As System.Windows.Forms.Form = Me
-        adjustForDPI(f, 0, 0)
+        adjustForDPI(Me, 0, 0)
         ' This reads Width and Height after adjustForDPI, so the background matches the adjusted
         ' size.
         Me.BackgroundImage = frmBackground(Me.Width, Me.Height)
