@@ -321,8 +321,6 @@ Public Class FilterEngine
       ' The copy operation is a shallow copy - the array elements 'point' to
       ' the entries in the original dictionary
       Dim arryQueries(0 To queryList.Count - 1) As Query
-      ' Removing entries while enumerating the dictionary would throw, so the values are copied
-      ' to an array first.
       queryList.Values.CopyTo(arryQueries, 0)
 
       ' Only the last pending entry in enumeration order goes to the dialog on this tick. Other
@@ -344,7 +342,7 @@ Public Class FilterEngine
     ' the dialog is up, so callbacks keep queuing.
     If (queryPending IsNot Nothing) And (askForm Is Nothing) Then
       ' New query & dialog can only be displayed if the current query is not being processed
-      ' Variables holing the post dialogue state of the IP list and block decision
+      ' Variables holding the post dialogue state of the IP list and block decision
       Dim bFound As Boolean
       Dim bAllow As Boolean
       SyncLock GetType(FilterEngine)
