@@ -1,6 +1,6 @@
 ''' <summary>
-''' Jobs 10 to 15: what the engine does with matched traffic, its counter, notifications and the
-''' remembered addresses.
+''' What the engine does with matched traffic, its counter, notifications and the remembered
+''' addresses.
 ''' </summary>
 Public Class EngineTests
 

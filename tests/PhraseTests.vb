@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 4 to 7: adding, removing and clearing private phrases, and their data.dat.
+''' Adding, removing and clearing private phrases, and their data.dat.
 ''' </summary>
 Public Class PhraseTests
 

@@ -1,8 +1,8 @@
 Imports uiexp
 
 ''' <summary>
-''' Jobs 1 to 3, 17, 18 and 20 to 23: start, the copies, the tray menu, the licence dialog, engine
-''' failure, error reports, registration events and the helpers.
+''' Start, the copies, the tray menu, the licence dialog, engine failure, error reports,
+''' registration events and the helpers.
 ''' </summary>
 Public Class ProgramTests
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 8, 9, 16 and 19: protection on and off, run on startup, the password and the close box.
+''' Protection on and off, run on startup, the password and the close box.
 ''' </summary>
 Public Class SettingsTests
 
